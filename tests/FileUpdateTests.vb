@@ -16,7 +16,7 @@ Public Class FileUpdateTests
         Start("origen", "destino", "usuario")
         Dim ok As String = FindWindow("OK")
         Assert.NotNull(ok)
-        Assert.Equal(4, Xdotool("search --name ^Label1$").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length)
+        Assert.Equal(4, Windows("^Label1$").Length)
         Assert.False(app.HasExited)
 
         Xdotool("mousemove --window " & ok & " 10 10 click 1")
@@ -42,7 +42,7 @@ Public Class FileUpdateTests
         Start(origen, destino, "backup", "incorrecta")
         Assert.NotNull(FindWindow("OK"))
         For Each label As String In {origen, destino, "backup"}
-            Assert.NotEqual("", Xdotool("search --name ^" & label & "$"))
+            Assert.NotEmpty(Windows("^" & label & "$"))
         Next
         Assert.False(IO.File.Exists(IO.Path.Combine(served, "copia.bak")))
         Assert.False(app.HasExited)
@@ -81,7 +81,11 @@ Public Class FileUpdateTests
     End Function
 
     Private Function FindWindow(ByVal name As String) As String
-        Return Xdotool("search --sync --name ^" & name & "$").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault()
+        Return Windows("^" & name & "$", "--sync ").FirstOrDefault()
+    End Function
+
+    Private Function Windows(ByVal pattern As String, Optional ByVal options As String = "") As String()
+        Return Xdotool("search " & options & "--name " & pattern).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     Private Function Xdotool(ByVal args As String) As String
