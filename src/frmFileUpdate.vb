@@ -7,7 +7,7 @@ Public Class frmFileUpdate
 
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmFileUpdate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
     Private Sub UpdateFile()
@@ -34,7 +34,7 @@ Public Class frmFileUpdate
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
-    Private Sub Form1_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
+    Private Sub frmFileUpdate_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
     End Sub
 
     Private Sub frmFileUpdate_Shown(sender As Object, e As EventArgs) Handles Me.Shown
